@@ -560,9 +560,6 @@ Public Class RptMT2241_Out
         ' below 1000000. CLng keeps the product within Long, because a store code such as 99999
         ' times 1000000 goes past the Integer range.
         Fields("TENPOMAKER_KEY").Value = CLng(drwDitail("TENPO")) * 1000000 + CLng(drwDitail("MAKER"))
-        ' The group footers use this store code for their share lookups. It holds the store of the
-        ' row fetched most recently, not a value captured per group.
-        mintTenpo = CInt(drwDitail("TENPO"))
 
         Fields("H_TENPO_CD").Value = Format(drwDitail("TENPO"), "####0")   '店舗コード
         ' Store code 99999 marks the all-stores total row. It gets a fixed name instead of a
@@ -712,6 +709,9 @@ Public Class RptMT2241_Out
     ''' </summary>
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
         Detail.Visible = True
+        ' The group footers that follow take their shares against the store of this row. FetchData
+        ' has already read the next row when they are formatted.
+        mintTenpo = CInt(lblD_Tenpo_CD.Text)
         ' These read the formatted text, such as "1,234", so the conversion depends on the current
         ' culture accepting the group separator.
         If CDec(txtD_KOSU.Text) = 0 And CDec(txtW_KOSU.Text) = 0 And CDec(txtM_KOSU.Text) = 0 _
@@ -751,7 +751,7 @@ Public Class RptMT2241_Out
         lblHH_MAKER_CD.Text = lblM_Maker_CD.Text
         lblHH_MAKER_NM.Text = lblM_Maker_NM.Text
 
-        ' The current store comes from the most recently fetched row (see FetchData).
+        ' The current store is the store of the group's last row (see Detail_Format).
         astrKey(0) = mintTenpo
         drwDetil2 = gdtbTenpoTotal.Rows.Find(astrKey)
         If drwDetil2 Is Nothing Then
