@@ -2,8 +2,12 @@
 
 ''' <summary>起動と同じに定義とサンプルを読み、画面に打ち込み、印刷を押してページを読む。</summary>
 Module Helper
+    Function SamplePath() As String
+        Return IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MT2241_Sample.xml")
+    End Function
+
     Function Print(ByVal strMode As String, Optional ByVal actBefore As Action = Nothing) As String
-        gsub初期設定(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MT2241_Sample.xml"))
+        gsub初期設定(SamplePath)
         Dim frm As frmプリント範囲 = gFrmプリント範囲
         frm.Show()
         Try
@@ -30,4 +34,18 @@ Module Helper
             frm.Close()
         End Try
     End Function
+
+    ''' <summary>行を "|" で繋ぎ、続く空白を一つにする（字下げは空白一つで残る）。</summary>
+    Function Flat(ByVal str As String) As String
+        Dim astr() As String = str.Split({vbNewLine, vbLf, vbFormFeed}, StringSplitOptions.None)
+        Return "|" & String.Join("|", astr.Select(Function(s) Text.RegularExpressions.Regex.Replace(s.TrimEnd, "\s+", " "))) & "|"
+    End Function
+
+    ''' <summary>データファイルの売上行のうち、店舗が条件に合うものを除く。</summary>
+    Sub RemoveRows(ByVal fnc As Func(Of String, Boolean))
+        Dim dtb As DataTable = gobjCommDB.mdtsData.Tables("URIAGE")
+        For intI As Integer = dtb.Rows.Count - 1 To 0 Step -1
+            If fnc(CStr(dtb.Rows(intI)("TENPO"))) Then dtb.Rows.RemoveAt(intI)
+        Next
+    End Sub
 End Module
