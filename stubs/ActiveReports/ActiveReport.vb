@@ -27,6 +27,7 @@ Public Class ActiveReport
     Private ReadOnly mlstPages As New List(Of List(Of udtPlaced))
     Private mlstPage As List(Of udtPlaced)      '作成中のページ、ページ間は Nothing
     Private msngPrintHeight As Single
+    Private msngFoot As Single                  'ページフッターの高さ
     Private msngY As Single
     Private mintPage As Integer
     Private mblnBody As Boolean
@@ -73,6 +74,7 @@ Public Class ActiveReport
             mlstSection.Add(sec)
             Sections.Add(sec.Name, sec)
         Next
+        msngFoot = mlstSection.OfType(Of PageFooter).Sum(Function(pf) pf.Height)
     End Sub
 
     Private Shared Function fncInch(ByVal xel As XmlElement, ByVal strAttr As String) As Single
@@ -151,8 +153,7 @@ Public Class ActiveReport
         sec.subFormat()
         If sec.Visible Then
             If mlstPage Is Nothing Then subStartPage()
-            Dim sngFoot As Single = mlstSection.OfType(Of PageFooter).Sum(Function(pf) pf.Height)
-            If mblnBody AndAlso msngY + sec.Height > msngPrintHeight - sngFoot Then
+            If mblnBody AndAlso msngY + sec.Height > msngPrintHeight - msngFoot Then
                 subEndPage()
                 subStartPage()
             End If
