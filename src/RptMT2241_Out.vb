@@ -563,11 +563,10 @@ Public Class RptMT2241_Out
 
         Fields("H_TENPO_CD").Value = Format(drwDitail("TENPO"), "####0")   '店舗コード
         ' Store code 99999 marks the all-stores total row. It gets a fixed name instead of a
-        ' store-master lookup, and the item-footer store code is hidden for it.
+        ' store-master lookup; Detail_Format hides the item-footer store code for it.
         If CInt(drwDitail("TENPO")) = 99999 Then
             Fields("H_TENPO_NM").Value = "全店舗合計"
             Fields("TENPO_NM").Value = "店舗合計"
-            lblH_Tenpo_CD.Visible = False
         Else
             Fields("H_TENPO_NM").Value = FncTenpo_Nm_Get(CInt(drwDitail("TENPO")))       '店舗名称
             Fields("TENPO_NM").Value = FncTenpo_Nm_Get(CInt(drwDitail("TENPO")))         '店舗名称
@@ -709,9 +708,11 @@ Public Class RptMT2241_Out
     ''' </summary>
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
         Detail.Visible = True
-        ' The group footers that follow take their shares against the store of this row. FetchData
-        ' has already read the next row when they are formatted.
+        ' The group footers that follow take their shares against the store of this row, and the
+        ' item footer hides its store code for the all-stores rows. FetchData has already read the
+        ' next row when they are formatted.
         mintTenpo = CInt(lblD_Tenpo_CD.Text)
+        lblH_Tenpo_CD.Visible = mintTenpo <> 99999
         ' These read the formatted text, such as "1,234", so the conversion depends on the current
         ' culture accepting the group separator.
         If CDec(txtD_KOSU.Text) = 0 And CDec(txtW_KOSU.Text) = 0 And CDec(txtM_KOSU.Text) = 0 _
