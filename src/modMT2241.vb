@@ -88,15 +88,6 @@ Public Module modMT2241
         Dim dtsData As New DataSet
         dtsData.ReadXml(strDataFile)
         gobjCommDB = New clsCommDB With {.mdtsData = dtsData}
-        gdtbTenpoTotal = New DataTable
-        gdtbTenpoTotal.Columns.Add("TENPO", GetType(Integer))
-        For Each str As String In {"D_URKEI", "W_URKEI", "M_URKEI"}
-            gdtbTenpoTotal.Columns.Add(str, GetType(Decimal))
-        Next
-        gdtbTenpoTotal.PrimaryKey = {gdtbTenpoTotal.Columns("TENPO")}
-        For Each drw As DataRow In dtsData.Tables("TENPO_TOTAL").Rows
-            gdtbTenpoTotal.Rows.Add(CInt(drw("TENPO")), CDec(drw("D_URKEI")), CDec(drw("W_URKEI")), CDec(drw("M_URKEI")))
-        Next
         gcntFP = New cntFP
         gobjEigyo = New clsEigyo
         gobj日付管理 = New cls日付管理
@@ -108,10 +99,24 @@ Public Module modMT2241
     End Function
 
     ''' <summary>
-    ''' データファイルのカラー・サイズ単位の行を、内訳の単位に集計して gdtbMain に入れる
+    ''' データファイルのカラー・サイズ単位の行のうち印刷範囲に入るものを、内訳の単位に集計して gdtbMain に入れる
     ''' （1:カラー 2:サイズ 3,4:カラーとサイズ）。SUB1 は一段目のコード、並びは店舗・メーカー・品番・一段目・二段目。
+    ''' 印刷範囲は YMD が日付の日で、店舗・メーカー（数）と品番（文字）が From～To の中（空の側は開く）。
+    ''' gdtbTenpoTotal にはその日の店舗合計を全店舗分入れる。
     ''' </summary>
     Public Sub gsubMainData作成(ByVal intMode As Integer)
+        Dim strYMD As String = Format(CDate(gFrmプリント範囲.txt日付From.Text), "yyyyMMdd")
+        gdtbTenpoTotal = New DataTable
+        gdtbTenpoTotal.Columns.Add("TENPO", GetType(Integer))
+        For Each str As String In {"D_URKEI", "W_URKEI", "M_URKEI"}
+            gdtbTenpoTotal.Columns.Add(str, GetType(Decimal))
+        Next
+        gdtbTenpoTotal.PrimaryKey = {gdtbTenpoTotal.Columns("TENPO")}
+        For Each drw As DataRow In gobjCommDB.mdtsData.Tables("TENPO_TOTAL").Rows
+            If CStr(drw("YMD")) = strYMD Then
+                gdtbTenpoTotal.Rows.Add(CInt(drw("TENPO")), CDec(drw("D_URKEI")), CDec(drw("W_URKEI")), CDec(drw("M_URKEI")))
+            End If
+        Next
         Dim dtb As New DataTable
         For Each str As String In {"TENPO", "MAKER", "COLOR", "SIZE"}
             dtb.Columns.Add(str, GetType(Integer))
@@ -124,6 +129,11 @@ Public Module modMT2241
         Next
         Dim dicRow As New Dictionary(Of String, DataRow)
         For Each drwURI As DataRow In gobjCommDB.mdtsData.Tables("URIAGE").Rows
+            With gFrmプリント範囲
+                If CStr(drwURI("YMD")) <> strYMD OrElse Not fnc範囲内(drwURI("TENPO"), .txt店舗From, .txt店舗To, True) _
+                    OrElse Not fnc範囲内(drwURI("MAKER"), .txtメーカーFrom, .txtメーカーTo, True) _
+                    OrElse Not fnc範囲内(drwURI("HINBAN"), .txt品番From, .txt品番to, False) Then Continue For
+            End With
             Dim intColor As Integer = If(intMode = 2, 0, CInt(drwURI("COLOR")))
             Dim intSize As Integer = If(intMode = 1, 0, CInt(drwURI("SIZE")))
             Dim strKey As String = String.Join(vbTab, drwURI("TENPO"), drwURI("MAKER"), drwURI("HINBAN"), intColor, intSize)
@@ -145,6 +155,12 @@ Public Module modMT2241
         dtv.Sort = "TENPO, MAKER, HINBAN, " & If(intMode = 4, "SIZE, COLOR", "COLOR, SIZE")
         gdtbMain = dtv.ToTable
     End Sub
+
+    ''' <summary>値が From～To の中か。空の From・To はその側を開く。blnNum は数で、他は文字で比べる。</summary>
+    Private Function fnc範囲内(ByVal obj As Object, ByVal txtFrom As TextBox, ByVal txtTo As TextBox, ByVal blnNum As Boolean) As Boolean
+        Dim fncCmp As Func(Of String, Integer) = Function(str) If(blnNum, Decimal.Compare(CDec(obj), CDec(str)), String.CompareOrdinal(CStr(obj), str))
+        Return (txtFrom.Text = "" OrElse fncCmp(txtFrom.Text) >= 0) AndAlso (txtTo.Text = "" OrElse fncCmp(txtTo.Text) <= 0)
+    End Function
 
     Public Function FncTenpo_Nm_Get(ByVal intTenpo As Integer) As String
         Return gobjCommDB.fnc名称取得("TENPO", "TENPONM", "TENPO", intTenpo)

@@ -73,6 +73,32 @@ Public Class PrintTests
         Dim str As String = Flat(Print("カラー→サイズ"))
         Assert.Contains("| 1 S 1 300 150.00% 3 900 90.00% 10 3,000 120.00%|", str)
         Assert.Contains("|2 青 2 500 4 1,000 125.00% 12 3,600 120.00%|", str)
-        Assert.Equal("", Print("カラー", Sub() RemoveRows(Function(s) True)))
+    End Sub
+
+    <Fact>
+    Sub PrintRange_SelectsTheDayAndTheRanges()
+        Dim str As String = Flat(Print("カラー", Sub()
+                                                  gFrmプリント範囲.txt店舗From.Text = ""
+                                                  gFrmプリント範囲.txt店舗To.Text = "10"
+                                              End Sub))
+        Assert.Contains("|[店舗合計] 1 本店|", str)
+        Assert.Contains("|[店舗合計] 2 駅前店|", str)
+        Assert.DoesNotContain("99999", str)
+        str = Print("カラー", Sub()
+                               gFrmプリント範囲.txtメーカーFrom.Text = "9"
+                               gFrmプリント範囲.txtメーカーTo.Text = "10"
+                           End Sub)
+        Assert.Contains("ABC商事", str)
+        Assert.DoesNotContain("XYZ工業", str)
+        str = Print("カラー", Sub()
+                               gFrmプリント範囲.txt品番From.Text = "B"
+                               gFrmプリント範囲.txt品番to.Text = ""
+                           End Sub)
+        Assert.Contains("ポロシャツ", str)
+        Assert.DoesNotContain("Tシャツ", str)
+        str = Flat(Print("カラー", Sub() gFrmプリント範囲.txt日付From.Text = "2026/12/17"))
+        Assert.Contains("| 1 赤 5 1,500 50.00% 150.00% 15 3,500 50.00% 100.00% 45 9,500 25.00% 95.00%|", str)
+        Assert.DoesNotContain("駅前店", str)
+        Assert.Equal("", Print("カラー", Sub() gFrmプリント範囲.txt日付From.Text = "2026/12/18"))
     End Sub
 End Class

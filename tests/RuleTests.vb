@@ -14,6 +14,7 @@ Public Class RuleTests
     <Fact>
     Sub MainData_SumsToTheModeAndSorts()
         gsub初期設定(SamplePath)
+        gFrmプリント範囲.txt日付From.Text = "2026/12/16"
         gsubMainData作成(2)
         Assert.Equal(10, gdtbMain.Rows.Count)
         Dim drw As DataRow = gdtbMain.Rows(0)
