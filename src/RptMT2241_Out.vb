@@ -1282,7 +1282,7 @@ Public Class RptMT2241_Out
                             '自由選択コードがセットされている場合
                         End If
 
-                        If .gudt項目Data(intI).mintFlag = 10 Or .gudt項目Data(intI).mintFlag = 10 Then
+                        If .gudt項目Data(intI).mintFlag = 10 Or .gudt項目Data(intI).mintFlag = 11 Then
                             intJ = intJ + 1
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
