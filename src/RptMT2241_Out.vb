@@ -12,7 +12,7 @@ Public Class RptMT2241_Out
     ''' Shading counter for detail rows. Detail_Format flips the colour on even/odd values, and the
     ''' group footers reset it so that the colour pattern restarts after each subtotal.
     ''' </summary>
-    Dim i As Integer = 1
+    Dim mint網掛 As Integer = 1
     'クラス内グローバル変数
     Dim mintGyo As Integer
     Dim mintDataMax As Integer  '行数
@@ -516,9 +516,7 @@ Public Class RptMT2241_Out
 
         ' Reset the paging and shading state at the start of the run.
         mintInitFlag = 0
-        ' The Me qualifier is required. This method declares a local i for the header index, which
-        ' hides the shading field of the same name.
-        Me.i = 0
+        mint網掛 = 0
         mintPage = 0
         mintGyo = 0
         mbln1LinePrint = True
@@ -729,12 +727,12 @@ Public Class RptMT2241_Out
         ' it to 0, so the next row is white; GrpFSUB1 sets it to 1, so the next row is WhiteSmoke.
         ' Hidden zero rows still advance the counter, so two visible rows in a row can end up with
         ' the same colour.
-        If i Mod 2 = 0 Then
+        If mint網掛 Mod 2 = 0 Then
             Detail.BackColor = Color.White
         Else
             Detail.BackColor = Color.WhiteSmoke
         End If
-        i = i + 1
+        mint網掛 = mint網掛 + 1
     End Sub
 
     ''' <summary>
@@ -804,7 +802,7 @@ Public Class RptMT2241_Out
             txtMAKER_M_ZENNEN.Text = Format(CDec(txtMAKER_M_KINGAKU.Text) / CDec(txtMAKER_ZM_KINGAKU.Text) * 100, "###0.00") & "%"
         End If
         ' Restart the shading so that the first row after a maker total is white.
-        i = 0
+        mint網掛 = 0
     End Sub
     ''' <summary>
     ''' Store total. Its share is taken against the all-stores total row, key 99999, so one store's
@@ -874,7 +872,7 @@ Public Class RptMT2241_Out
             txtTENPO_M_ZENNEN.Text = Format(CDec(txtTENPO_M_KINGAKU.Text) / CDec(txtTENPO_ZM_KINGAKU.Text) * 100, "###0.00") & "%"
         End If
         ' Restart the shading so that the first row after a store total is white.
-        i = 0
+        mint網掛 = 0
     End Sub
     Private Sub PageHeader_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles PageHeader.Format
         ' Clear the weather on every page, so that a failed lookup does not leave the previous
@@ -985,7 +983,7 @@ Public Class RptMT2241_Out
             txtSM_ZENNEN.Text = Format(CDec(txtSM_KINGAKU.Text) / CDec(txtSZM_KINGAKU.Text), "0.00%")
         End If
         ' Set to 1, not 0, so the first row after a colour/size subtotal is WhiteSmoke.
-        i = 1
+        mint網掛 = 1
     End Sub
     Private Sub GrpFHINBAN_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpFHINBAN.Format
 
