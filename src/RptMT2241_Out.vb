@@ -532,13 +532,10 @@ Public Class RptMT2241_Out
         gcntFP.mcntFPintPbar(0) = mintDitailMax
     End Sub
 
-    Private Sub RptMT2241_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
-        Dim mintColumnMax As Integer = gdtbMain.Columns.Count
+    Private Sub RptMT2241_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         Dim drwDitail As DataRow                        'レコード オブジェクト
         Dim astrKey(0) As Object
-        Dim intLoop As Integer
         Dim drwDetil2 As DataRow                        'レコード オブジェクト
-        intLoop = 0
         ' mintI is the index of the next gdtbMain row. Setting EOF once it passes the last row
         ' ends the report, and an empty table ends the report at the first fetch.
         If mintI > mintDitailMax - 1 Then
