@@ -1145,7 +1145,7 @@ Public Class RptMT2241_Out
             lblH3.Text = .mstrHeaderNm3 '日付：
             ' PageHeader_Format parses this text into a yyyymmdd integer for the weather lookup.
             ' It must therefore stay in a slash-separated date form.
-            lblH4.Text = CType(gFrmプリント範囲.txt日付From, TextBox).Text                    '日付From 20021101
+            lblH4.Text = gFrmプリント範囲.txt日付From.Text                    '日付From 20021101
             ' The integer dates are shown with slashes. For example, Format(20040101,
             ' "0000/00/00") gives "2004/01/01".
             lblH5.Text = Format(gobj日付管理.mintStart週日付, "0000/00/00") & "-" & Format(gobj日付管理.mintEnd週日付, "0000/00/00")    '前年同週 20040101
@@ -1266,11 +1266,11 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt店舗From, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt店舗From.Text
                             ' A To value is stored only in all-stores mode. For a single store,
                             ' TOFLAG keeps its default of 0 and the header shows one store code.
                             If gintIni処理店舗 = 99999 Then
-                                drwTitle("TO") = CType(gFrmプリント範囲.txt店舗To, TextBox).Text
+                                drwTitle("TO") = gFrmプリント範囲.txt店舗To.Text
                                 drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             End If
                             dtbTitle.Rows.Add(drwTitle)
@@ -1297,8 +1297,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt年月From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt年月To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt年月From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt年月To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
 
@@ -1310,11 +1310,11 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt日付From, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt日付From.Text
                             ' The date range end is recorded only when the To box is visible on
                             ' the form. Otherwise the row prints as a single date.
-                            If CType(gFrmプリント範囲.txt日付To, TextBox).Visible = True Then
-                                drwTitle("TO") = CType(gFrmプリント範囲.txt日付To, TextBox).Text
+                            If gFrmプリント範囲.txt日付To.Visible = True Then
+                                drwTitle("TO") = gFrmプリント範囲.txt日付To.Text
                                 drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             End If
                             dtbTitle.Rows.Add(drwTitle)
@@ -1327,8 +1327,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt大分類From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt大分類To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt大分類From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt大分類To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1340,8 +1340,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt分類From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt分類To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt分類From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt分類To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1353,8 +1353,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt部門From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt部門To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt部門From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt部門To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                             '自由選択コードがセットされている場合
@@ -1378,8 +1378,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt仕入先From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt仕入先To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt仕入先From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt仕入先To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1399,8 +1399,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txtメーカーFrom, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txtメーカーTo, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txtメーカーFrom.Text
+                            drwTitle("TO") = gFrmプリント範囲.txtメーカーTo.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                             '自由選択コードがセットされている場合
@@ -1423,8 +1423,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt商品From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt商品To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt商品From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt商品To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1436,8 +1436,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt得意先From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt得意先To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt得意先From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt得意先To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1447,8 +1447,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt担当者From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt担当者To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt担当者From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt担当者To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1459,8 +1459,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txtクラスFrom, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txtクラスTo, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txtクラスFrom.Text
+                            drwTitle("TO") = gFrmプリント範囲.txtクラスTo.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1472,8 +1472,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt委託From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt委託To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt委託From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt委託To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1485,8 +1485,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txtレポートFrom, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txtレポートTo, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txtレポートFrom.Text
+                            drwTitle("TO") = gFrmプリント範囲.txtレポートTo.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1498,8 +1498,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txtレジFrom, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txtレジTo, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txtレジFrom.Text
+                            drwTitle("TO") = gFrmプリント範囲.txtレジTo.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1511,8 +1511,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt品番From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt品番to, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt品番From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt品番to.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1524,8 +1524,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txtカラーFrom, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txtカラーTo, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txtカラーFrom.Text
+                            drwTitle("TO") = gFrmプリント範囲.txtカラーTo.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1537,8 +1537,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txtサイズFrom, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txtサイズTo, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txtサイズFrom.Text
+                            drwTitle("TO") = gFrmプリント範囲.txtサイズTo.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1550,8 +1550,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt季節From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt季節To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt季節From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt季節To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1571,8 +1571,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt年月日From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt年月日To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt年月日From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt年月日To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1582,8 +1582,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt年月日２From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt年月日２To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt年月日２From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt年月日２To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1594,8 +1594,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt年月日３From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt年月日３To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt年月日３From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt年月日３To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
@@ -1605,8 +1605,8 @@ Public Class RptMT2241_Out
                             drwTitle = dtbTitle.NewRow()
                             drwTitle("POSY") = .gudt項目Data(intI).mintPosY  '項目POSY格納
                             drwTitle("NAME") = Replace(.gudt項目Data(intI).mstrName, "*", "") '項目名称格納
-                            drwTitle("FROM") = CType(gFrmプリント範囲.txt年月日４From, TextBox).Text
-                            drwTitle("TO") = CType(gFrmプリント範囲.txt年月日４To, TextBox).Text
+                            drwTitle("FROM") = gFrmプリント範囲.txt年月日４From.Text
+                            drwTitle("TO") = gFrmプリント範囲.txt年月日４To.Text
                             drwTitle("TOFLAG") = .gudt項目Data(intI).mintToTxtFlag
                             dtbTitle.Rows.Add(drwTitle)
                         End If
