@@ -69,7 +69,7 @@ Public Class PrintTests
     End Sub
 
     <Fact>
-    Sub ErrorPaths_StoreWithoutTotalAndNoData()
+    Sub ErrorPaths_StoreWithoutTotal()
         Dim str As String = Flat(Print("カラー→サイズ"))
         Assert.Contains("| 1 S 1 300 150.00% 3 900 90.00% 10 3,000 120.00%|", str)
         Assert.Contains("|2 青 2 500 4 1,000 125.00% 12 3,600 120.00%|", str)
