@@ -62,10 +62,8 @@ Public Class ActiveReport
                     Case "Label" : ctl = New Label
                     Case Else : ctl = New Line
                 End Select
-                ctl.Name = xctl.GetAttribute("Name")
                 ctl.Left = fncInch(xctl, "Left")
                 ctl.Top = fncInch(xctl, "Top")
-                ctl.Width = fncInch(xctl, "Width")
                 ctl.Text = xctl.GetAttribute("Text")
                 ctl.DataField = xctl.GetAttribute("DataField")
                 ctl.Visible = xctl.GetAttribute("Visible") <> "False"

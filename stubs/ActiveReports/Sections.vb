@@ -45,10 +45,8 @@ End Class
 
 ''' <summary>コントロール共通。位置はインチ。</summary>
 Public Class ARControl
-    Public Name As String = ""
     Public Left As Single
     Public Top As Single
-    Public Width As Single
     Public Visible As Boolean = True
     Public DataField As String = ""
     Public Text As String = ""
